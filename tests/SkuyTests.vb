@@ -51,6 +51,16 @@ Public Class SkuyTests
 	End Sub
 
 	<Fact>
+	Public Sub DisposedCallbackIsNotContinuedButStillReported()
+		Dim f As New Skuy
+		Dim callback As New Callback
+		callback.Dispose()
+		f.Unduhan.OnBeforeDownload(Nothing, Nothing, New DownloadItem With {.SuggestedFileName = "a"}, callback)
+		Assert.Null(callback.Jalan)
+		Assert.Equal(f.Unduhan.FullFileName, f.Status.Text)
+	End Sub
+
+	<Fact>
 	Public Sub PopupLoadsInTheSameBrowser()
 		Dim f As New Skuy
 		Dim tujuan = Berkas("b.html", "<a href='c.html'>Terus</a>")
