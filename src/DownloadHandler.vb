@@ -37,9 +37,8 @@ Public Class DownloadHandler : Implements CefSharp.IDownloadHandler
 			RaiseEvent _DownloadProgress(downloadItem)
 		End If
 		If downloadItem.IsComplete Then
-			' Reports the path stored by the most recent OnBeforeDownload, with the bytes received
-			' as the length.
-			RaiseEvent DownloadFinish(FullFileName, downloadItem.ReceivedBytes)
+			' Reports this download's own path, with the bytes received as the length.
+			RaiseEvent DownloadFinish(downloadItem.FullPath, downloadItem.ReceivedBytes)
 		End If
 
 	End Sub

@@ -61,6 +61,15 @@ Public Class SkuyTests
 	End Sub
 
 	<Fact>
+	Public Sub FinishNamesTheDownloadThatFinished()
+		Dim f As New Skuy
+		Dim satu As New DownloadItem With {.FullPath = "satu.bin", .ReceivedBytes = 7, .IsComplete = True}
+		f.Unduhan.OnBeforeDownload(Nothing, Nothing, New DownloadItem With {.SuggestedFileName = "dua.bin"}, New Callback)
+		f.Unduhan.OnDownloadUpdated(Nothing, Nothing, satu, Nothing)
+		Assert.Equal("satu.bin (7 bytes)", f.Status.Text)
+	End Sub
+
+	<Fact>
 	Public Sub PopupLoadsInTheSameBrowser()
 		Dim f As New Skuy
 		Dim tujuan = Berkas("b.html", "<a href='c.html'>Terus</a>")

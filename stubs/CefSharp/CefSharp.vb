@@ -47,6 +47,7 @@ Namespace CefSharp
 	Public Class DownloadItem
 		Public Property Url As String
 		Public Property SuggestedFileName As String
+		Public Property FullPath As String
 		Public Property TotalBytes As Long
 		Public Property ReceivedBytes As Long
 		Public Property PercentComplete As Integer

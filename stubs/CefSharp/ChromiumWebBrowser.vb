@@ -77,6 +77,7 @@ Namespace CefSharp.WinForms
 			Dim callback As New BeforeDownloadCallback
 			DownloadHandler?.OnBeforeDownload(Me, Me, item, callback)
 			If callback.Path Is Nothing Then Return
+			item.FullPath = callback.Path
 			Dim buffer(8191) As Byte
 			Using masuk = jawab.GetResponseStream(), keluar = File.Create(callback.Path)
 				Dim n = masuk.Read(buffer, 0, buffer.Length)
