@@ -45,7 +45,6 @@ Namespace CefSharp
 	End Interface
 
 	Public Class DownloadItem
-		Public Property Url As String
 		Public Property SuggestedFileName As String
 		Public Property FullPath As String
 		Public Property TotalBytes As Long

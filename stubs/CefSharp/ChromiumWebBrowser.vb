@@ -31,7 +31,7 @@ Namespace CefSharp.WinForms
 						Tampil(url, (From m As Match In Regex.Matches(html, "<a\s([^>]*)>(.*?)</a>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
 						             Select Tautan(m, jawab.ResponseUri)).ToArray())
 					Else
-						Unduh(jawab, url, If(nama = "", "download", nama))
+						Unduh(jawab, If(nama = "", "download", nama))
 					End If
 				End Using
 			Catch ex As Exception
@@ -72,8 +72,8 @@ Namespace CefSharp.WinForms
 			End If
 		End Sub
 
-		Private Sub Unduh(jawab As WebResponse, url As String, nama As String)
-			Dim item As New DownloadItem With {.Url = url, .SuggestedFileName = nama, .TotalBytes = jawab.ContentLength, .PercentComplete = -1}
+		Private Sub Unduh(jawab As WebResponse, nama As String)
+			Dim item As New DownloadItem With {.SuggestedFileName = nama, .TotalBytes = jawab.ContentLength, .PercentComplete = -1}
 			Dim callback As New BeforeDownloadCallback
 			DownloadHandler?.OnBeforeDownload(Me, Me, item, callback)
 			If callback.Path Is Nothing Then Return
