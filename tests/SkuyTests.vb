@@ -27,36 +27,25 @@ Public Class SkuyTests
 		File.Delete(tujuan)
 	End Sub
 
-	Private Class Callback : Implements IBeforeDownloadCallback
-		Public Jalan As String
-		Public ReadOnly Property IsDisposed As Boolean Implements IBeforeDownloadCallback.IsDisposed
-		Public Sub [Continue](downloadPath As String, showDialog As Boolean) Implements IBeforeDownloadCallback.Continue
-			Jalan = downloadPath
-		End Sub
-		Public Sub Dispose() Implements IDisposable.Dispose
-			_IsDisposed = True
-		End Sub
-	End Class
-
 	<Theory>
 	<InlineData("a/b.txt", "a_b.txt")>
 	<InlineData("..", "__")>
 	Public Sub SuggestedNameCannotLeaveTheFolder(saran As String, hasil As String)
 		Dim f As New Skuy
 		f.TLDownload.Text = Path.GetTempPath()
-		Dim callback As New Callback
+		Dim callback As New WinForms.ChromiumWebBrowser.BeforeDownloadCallback
 		f.Unduhan.OnBeforeDownload(Nothing, Nothing, New DownloadItem With {.SuggestedFileName = saran}, callback)
-		Assert.Equal(Path.Combine(Path.GetTempPath(), hasil), callback.Jalan)
+		Assert.Equal(Path.Combine(Path.GetTempPath(), hasil), callback.Path)
 		Assert.True(callback.IsDisposed)
 	End Sub
 
 	<Fact>
 	Public Sub DisposedCallbackIsNotContinuedButStillReported()
 		Dim f As New Skuy
-		Dim callback As New Callback
+		Dim callback As New WinForms.ChromiumWebBrowser.BeforeDownloadCallback
 		callback.Dispose()
 		f.Unduhan.OnBeforeDownload(Nothing, Nothing, New DownloadItem With {.SuggestedFileName = "a"}, callback)
-		Assert.Null(callback.Jalan)
+		Assert.Null(callback.Path)
 		Assert.Equal(f.Unduhan.FullFileName, f.Status.Text)
 	End Sub
 
@@ -64,7 +53,7 @@ Public Class SkuyTests
 	Public Sub FinishNamesTheDownloadThatFinished()
 		Dim f As New Skuy
 		Dim satu As New DownloadItem With {.FullPath = "satu.bin", .ReceivedBytes = 7, .IsComplete = True}
-		f.Unduhan.OnBeforeDownload(Nothing, Nothing, New DownloadItem With {.SuggestedFileName = "dua.bin"}, New Callback)
+		f.Unduhan.OnBeforeDownload(Nothing, Nothing, New DownloadItem With {.SuggestedFileName = "dua.bin"}, New WinForms.ChromiumWebBrowser.BeforeDownloadCallback)
 		f.Unduhan.OnDownloadUpdated(Nothing, Nothing, satu, Nothing)
 		Assert.Equal("satu.bin (7 bytes)", f.Status.Text)
 	End Sub

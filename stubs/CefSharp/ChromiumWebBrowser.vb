@@ -93,7 +93,7 @@ Namespace CefSharp.WinForms
 			DownloadHandler.OnDownloadUpdated(Me, Me, item, Nothing)
 		End Sub
 
-		Private Class BeforeDownloadCallback : Implements IBeforeDownloadCallback
+		Public Class BeforeDownloadCallback : Implements IBeforeDownloadCallback
 			Public Path As String
 			Public ReadOnly Property IsDisposed As Boolean Implements IBeforeDownloadCallback.IsDisposed
 
