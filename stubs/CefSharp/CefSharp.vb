@@ -47,7 +47,6 @@ Namespace CefSharp
 	Public Class DownloadItem
 		Public Property SuggestedFileName As String
 		Public Property FullPath As String
-		Public Property TotalBytes As Long
 		Public Property ReceivedBytes As Long
 		Public Property PercentComplete As Integer
 		Public Property IsComplete As Boolean

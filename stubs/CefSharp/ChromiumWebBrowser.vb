@@ -73,7 +73,7 @@ Namespace CefSharp.WinForms
 		End Sub
 
 		Private Sub Unduh(jawab As WebResponse, nama As String)
-			Dim item As New DownloadItem With {.SuggestedFileName = nama, .TotalBytes = jawab.ContentLength, .PercentComplete = -1}
+			Dim item As New DownloadItem With {.SuggestedFileName = nama, .PercentComplete = -1}
 			Dim callback As New BeforeDownloadCallback
 			DownloadHandler?.OnBeforeDownload(Me, Me, item, callback)
 			If callback.Path Is Nothing Then Return
@@ -84,7 +84,7 @@ Namespace CefSharp.WinForms
 				Do While n > 0
 					keluar.Write(buffer, 0, n)
 					item.ReceivedBytes += n
-					If item.TotalBytes > 0 Then item.PercentComplete = CInt(item.ReceivedBytes * 100 \ item.TotalBytes)
+					If jawab.ContentLength > 0 Then item.PercentComplete = CInt(item.ReceivedBytes * 100 \ jawab.ContentLength)
 					DownloadHandler.OnDownloadUpdated(Me, Me, item, Nothing)
 					n = masuk.Read(buffer, 0, buffer.Length)
 				Loop
